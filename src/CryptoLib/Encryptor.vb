@@ -21,6 +21,7 @@ Public NotInheritable Class Encryptor
         Dim md5hasher As New Security.Cryptography.MD5CryptoServiceProvider()
         md5hasher.ComputeHash(Encoding.ASCII.GetBytes(text))
         Dim hash() As Byte = md5hasher.Hash()
+        md5hasher.Dispose()
         Dim buff As New StringBuilder()
 
         For i As Integer = 0 To hash.Length - 1
